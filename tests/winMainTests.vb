@@ -117,4 +117,31 @@ Public Class winMainTests
         End Using
     End Sub
 
+    <Fact>
+    Sub ApplyPresetCopiesToConfigAndWaitsForGame()
+        MakePreset("Duel", "UTGame.ini", "Mine.ini")
+        Dim cwd = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs")
+        Try
+            Using form = Open()
+                Dim clock = Stopwatch.StartNew()
+                List(form).SelectedItem = NewPreset
+                Click(form, "btnApplyPreset")
+                Assert.True(clock.Elapsed.TotalSeconds < 1, "no game starts")
+                Assert.Equal(2, Directory.GetFiles(Config).Length)
+
+                List(form).SelectedItem = " Duel"
+                clock.Restart()
+                Click(form, "btnApplyPreset")
+                ' The stand-in game ends by itself after two seconds.
+                Assert.True(clock.Elapsed.TotalSeconds >= 1.9, "the game ran")
+                Assert.Equal({"Duel", "config", "Duel"}, {"UTGame.ini", "UTInput.ini", "Mine.ini"}.Select(Function(f) File.ReadAllText(Path.Combine(Config, f))))
+                Assert.True(form.Controls.OfType(Of Button)().All(Function(b) b.Enabled))
+                Assert.Equal({" Duel", NewPreset}, List(form).Items.Cast(Of String)())
+            End Using
+        Finally
+            Environment.CurrentDirectory = cwd
+        End Try
+    End Sub
+
 End Class
