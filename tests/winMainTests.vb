@@ -49,13 +49,13 @@ Public Class winMainTests
                     dialog.Close() ' one more than asked for: the count below fails
                     Return
                 End If
+                Dim answer = pending.Dequeue()
                 Dim box = dialog.Controls.OfType(Of TextBox)().FirstOrDefault()
                 If box IsNot Nothing Then
-                    box.Text = pending.Dequeue()
+                    box.Text = answer
                     CType(dialog.AcceptButton, Button).PerformClick()
                 Else
-                    Dim answer = pending.Dequeue()
-                    dialog.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer).PerformClick()
+                    dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = answer).PerformClick()
                 End If
             End Sub
         t.Start()
