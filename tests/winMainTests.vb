@@ -33,6 +33,14 @@ Public Class winMainTests
         Return CType(form.Controls("lstPresets"), ListBox)
     End Function
 
+    Private Function Items(form As Form) As String()
+        Return List(form).Items.Cast(Of String)().ToArray()
+    End Function
+
+    Private Function Read(dir As String, ParamArray files() As String) As String()
+        Return files.Select(Function(f) File.ReadAllText(Path.Combine(dir, f))).ToArray()
+    End Function
+
     ' Presses a button of the form and answers the modal dialogs it opens, in turn, as a user
     ' would, from a timer on the form's thread: a text is typed into an input box and accepted,
     ' otherwise the message box's button of that name is pressed.
@@ -68,12 +76,12 @@ Public Class winMainTests
     Sub StartMakesPresetFolderAndListsPresets()
         Using form = Open()
             Assert.True(Directory.Exists(Presets))
-            Assert.Equal({NewPreset}, List(form).Items.Cast(Of String)())
+            Assert.Equal({NewPreset}, Items(form))
         End Using
         MakePreset("Duel")
         MakePreset("CTF")
         Using form = Open()
-            Assert.Equal({" CTF", " Duel", NewPreset}, List(form).Items.Cast(Of String)())
+            Assert.Equal({" CTF", " Duel", NewPreset}, Items(form))
         End Using
     End Sub
 
@@ -83,8 +91,8 @@ Public Class winMainTests
             List(form).SelectedItem = NewPreset
             Click(form, "btnUpdatePreset", "My Preset", "OK")
             Dim dir = Path.Combine(Presets, "My Preset")
-            Assert.Equal({"config", "config"}, {File.ReadAllText(Path.Combine(dir, "UTGame.ini")), File.ReadAllText(Path.Combine(dir, "UTInput.ini"))})
-            Assert.Equal({" My Preset", NewPreset}, List(form).Items.Cast(Of String)())
+            Assert.Equal({"config", "config"}, Read(dir, "UTGame.ini", "UTInput.ini"))
+            Assert.Equal({" My Preset", NewPreset}, Items(form))
 
             List(form).SelectedItem = NewPreset
             Click(form, "btnUpdatePreset", "")
@@ -99,9 +107,7 @@ Public Class winMainTests
             List(form).SelectedItem = " Duel"
             Click(form, "btnUpdatePreset", "OK")
         End Using
-        Assert.Equal("config", File.ReadAllText(Path.Combine(dir, "UTGame.ini")))
-        Assert.Equal("config", File.ReadAllText(Path.Combine(dir, "UTInput.ini")))
-        Assert.Equal("Duel", File.ReadAllText(Path.Combine(dir, "Mine.ini")))
+        Assert.Equal({"config", "config", "Duel"}, Read(dir, "UTGame.ini", "UTInput.ini", "Mine.ini"))
     End Sub
 
     <Fact>
@@ -113,7 +119,7 @@ Public Class winMainTests
             Assert.True(Directory.Exists(dir))
             Click(form, "btnDelPreset", "Yes")
             Assert.False(Directory.Exists(dir))
-            Assert.Equal({NewPreset}, List(form).Items.Cast(Of String)())
+            Assert.Equal({NewPreset}, Items(form))
         End Using
     End Sub
 
@@ -135,9 +141,9 @@ Public Class winMainTests
                 Click(form, "btnApplyPreset")
                 ' The stand-in game ends by itself after two seconds.
                 Assert.True(clock.Elapsed.TotalSeconds >= 1.9, "the game ran")
-                Assert.Equal({"Duel", "config", "Duel"}, {"UTGame.ini", "UTInput.ini", "Mine.ini"}.Select(Function(f) File.ReadAllText(Path.Combine(Config, f))))
+                Assert.Equal({"Duel", "config", "Duel"}, Read(Config, "UTGame.ini", "UTInput.ini", "Mine.ini"))
                 Assert.True(form.Controls.OfType(Of Button)().All(Function(b) b.Enabled))
-                Assert.Equal({" Duel", NewPreset}, List(form).Items.Cast(Of String)())
+                Assert.Equal({" Duel", NewPreset}, Items(form))
             End Using
         Finally
             Environment.CurrentDirectory = cwd
