@@ -22,7 +22,8 @@ Public Class winMain
 
         pdir = Dir(UserDir & "UTGame\ConfigPresets\*.*", vbDirectory)
         While pdir <> ""
-            If pdir <> "" Then
+            ' Dir also returns plain files, and on Windows the "." and ".." entries: none is a preset.
+            If pdir <> "." AndAlso pdir <> ".." AndAlso (GetAttr(UserDir & "UTGame\ConfigPresets\" & pdir) And vbDirectory) = vbDirectory Then
                 ' The leading space sorts ahead of '>' in the sorted list, which keeps the
                 ' new-preset entry last. Mid(..., 2) strips the space again wherever the preset
                 ' name is needed.
@@ -86,7 +87,11 @@ Public Class winMain
         Application.DoEvents()
         ' With Wait set to True this blocks until the game exits. The DoEvents above lets the
         ' disabled buttons and the "game running" item paint first.
-        Shell(UTDir & "ut3.exe", AppWinStyle.NormalFocus, True)
+        Try
+            Shell(UTDir & "ut3.exe", AppWinStyle.NormalFocus, True)
+        Catch ex As FileNotFoundException
+            MsgBox("Could not start '" & UTDir & "ut3.exe': " & ex.Message, MsgBoxStyle.OkOnly, "Game not found....")
+        End Try
         Application.DoEvents()
         btnApplyPreset.Enabled = True
         btnDelPreset.Enabled = True

@@ -80,6 +80,7 @@ Public Class winMainTests
         End Using
         MakePreset("Duel")
         MakePreset("CTF")
+        File.WriteAllText(Path.Combine(Presets, "notes.txt"), "not a preset")
         Using form = Open()
             Assert.Equal({" CTF", " Duel", NewPreset}, Items(form))
         End Using
